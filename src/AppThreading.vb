@@ -1,0 +1,18 @@
+Module AppThreading
+    Public PingThreadResult As Integer = 0
+    Public Sub StartPingThread()
+        Dim Task1 As New Task(AddressOf PingThread)
+        Task1.Start()
+    End Sub
+    ''' <summary>
+    ''' Runs forever, switching PingThreadResult between 1 and 0, each value held about one second.
+    ''' </summary>
+    Public Sub PingThread()
+        Do While True
+            Threading.Thread.Sleep(1000)
+            PingThreadResult = 1
+            Threading.Thread.Sleep(1000)
+            PingThreadResult = 0
+        Loop
+    End Sub
+End Module
