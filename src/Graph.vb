@@ -30,7 +30,7 @@ Module Graph
 #Region "Loading"
     Public Sub UpdateDimensions()
         Dimensions = FormMain.GraphBox.DisplayRectangle
-        _GraphBitmap = New Bitmap(Dimensions.Width, Dimensions.Height, Imaging.PixelFormat.Format24bppRgb)
+        _GraphBitmap = New Bitmap(Dimensions.Width, Dimensions.Height, Imaging.PixelFormat.Format32bppRgb)
         _Graphics = Graphics.FromImage(_GraphBitmap)
         _Graphics.CompositingMode = CompositingMode.SourceOver
         _Graphics.SmoothingMode = SmoothingMode.HighQuality
