@@ -76,9 +76,9 @@ Partial Public Class FormMain
 
     Private Sub TextBoxAddress_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBoxAddress.LostFocus
         Dim NewAddress As String = TextBoxAddress.Text
-        ' An unchanged address skips the test. If the test fails, the old address is kept and the
-        ' timer is left stopped.
-        If Ping.Address = NewAddress Then Return
+        ' An unchanged address skips the test while pinging goes on. If the test fails, the old
+        ' address is kept and the timer is left stopped, so typing the old address back tests it.
+        If Ping.Address = NewAddress AndAlso PingTimer.Enabled Then Return
         PingTimer.Stop()
         If Ping.Test(NewAddress) Then
             Ping.Address = NewAddress

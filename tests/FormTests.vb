@@ -49,7 +49,7 @@ Public Class FormTests
             Assert.Equal("127.0.0.1", Ping.Address)
             Assert.False(Form.PingTimer.Enabled)
         Next
-        For Each Good In {"127.0.0.2", "127.0.0.1"}
+        For Each Good In {"127.0.0.1", "127.0.0.2", "127.0.0.1"}
             Form.TextBoxAddress.Text = Good
             Raise(Form.TextBoxAddress, "OnLostFocus", EventArgs.Empty)
             Assert.Equal(Color.White, Form.TextBoxAddress.BackColor)
