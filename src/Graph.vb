@@ -30,6 +30,8 @@ Module Graph
 #Region "Loading"
     Public Sub UpdateDimensions()
         Dimensions = FormMain.GraphBox.DisplayRectangle
+        If _Graphics IsNot Nothing Then _Graphics.Dispose()
+        If _GraphBitmap IsNot Nothing Then _GraphBitmap.Dispose()
         _GraphBitmap = New Bitmap(Dimensions.Width, Dimensions.Height, Imaging.PixelFormat.Format32bppRgb)
         _Graphics = Graphics.FromImage(_GraphBitmap)
         _Graphics.CompositingMode = CompositingMode.SourceOver
