@@ -14,7 +14,7 @@ Public Class FFT
         End If
 
     End Sub
-    Sub ComplexFFT(ByVal data() As Double, ByVal number_of_samples As Integer, ByVal sample_rate As Integer, ByVal sign As Integer)
+    Function ComplexFFT(ByVal data() As Double, ByVal number_of_samples As Integer, ByVal sample_rate As Integer, ByVal sign As Integer) As Long
 
         'Initailize all local variables.
 
@@ -147,8 +147,9 @@ Public Class FFT
         Next
         ' Converts the slot index to a bin number; slot 6 is bin 3.
         peakIndex = peakIndex / 2
+        Return peakIndex
 
-    End Sub
+    End Function
 
     Sub Swap(ByRef a As Object, ByRef b As Object)
         Dim tempVariable As Object
