@@ -9,7 +9,7 @@ Partial Public Class FormMain
     Private BorderWidth As Integer
     Private TitleBarHeight As Integer
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FormMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Application.AddMessageFilter(New MyAppFilter(Me))
         ' Measured once here, while the form still has its sizable frame; SwitchFormState uses
         ' these to keep the graph in place when the frame comes and goes.
@@ -37,16 +37,16 @@ Partial Public Class FormMain
         End Select
     End Sub
 
-    Private Sub Form1_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub FormMain_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Settings.SaveSettings()
     End Sub
 
-    Private Sub Form1_ResizeEnd(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.ResizeEnd
+    Private Sub FormMain_ResizeEnd(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.ResizeEnd
         Graph.UpdateDimensions()
         PaintGraph()
     End Sub
 
-    Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PingTimer.Tick
+    Private Sub PingTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PingTimer.Tick
         ' The timer stays stopped while Measure and the repaint run, so ticks never stack up, and
         ' each interval counts from the end of the paint.
         PingTimer.Stop()
@@ -63,7 +63,7 @@ Partial Public Class FormMain
 
 #Region "GUI Control"
 
-    Private Sub NumericUpDown1_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PingSpeedControl.ValueChanged
+    Private Sub PingSpeedControl_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PingSpeedControl.ValueChanged
         Try
             PingTimer.Interval = Convert.ToInt32(PingSpeedControl.Value)
         Catch ex As Exception
