@@ -23,17 +23,17 @@ Partial Public Class FormMain
         PaintGraph()
     End Sub
 
-    Public Sub FormTurboPING2_KeyDown(ByVal Shift As Boolean, ByVal e As System.Windows.Forms.KeyEventArgs)
-        Dim Step1 As Integer = IIf(Shift, 10, 1)
+    Public Sub FormMain_KeyDown(ByVal Shift As Boolean, ByVal e As System.Windows.Forms.KeyEventArgs)
+        Dim StepSize As Integer = IIf(Shift, 10, 1)
         Select Case e.KeyCode
             Case Keys.Left
-                Me.Left -= Step1
+                Me.Left -= StepSize
             Case Keys.Right
-                Me.Left += Step1
+                Me.Left += StepSize
             Case Keys.Up
-                Me.Top -= Step1
+                Me.Top -= StepSize
             Case Keys.Down
-                Me.Top += Step1
+                Me.Top += StepSize
         End Select
     End Sub
 

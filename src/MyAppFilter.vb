@@ -13,7 +13,7 @@ Public Class MyAppFilter
 
     Public Function PreFilterMessage(ByRef m As Message) As Boolean Implements IMessageFilter.PreFilterMessage
         If m.Msg = WM_KEYDOWN Then
-            Form.FormTurboPING2_KeyDown(Control.ModifierKeys.HasFlag(Keys.Shift), New KeyEventArgs(CType(m.WParam.ToInt32(), Keys)))
+            Form.FormMain_KeyDown(Control.ModifierKeys.HasFlag(Keys.Shift), New KeyEventArgs(CType(m.WParam.ToInt32(), Keys)))
         End If
         Return False
     End Function
