@@ -1,8 +1,8 @@
 Module AppThreading
     Public PingThreadResult As Integer = 0
     Public Sub StartPingThread()
-        Dim Task1 As New Task(AddressOf PingThread)
-        Task1.Start()
+        Dim PingTask As New Task(AddressOf PingThread)
+        PingTask.Start()
     End Sub
     ''' <summary>
     ''' Runs forever, switching PingThreadResult between 1 and 0, each value held about one second.
