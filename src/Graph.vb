@@ -22,7 +22,6 @@ Module Graph
     Public PingsPerPixel As Integer = 1 ' THIS WILL CONTROL HOW MANY PIXELS WIDE EACH PING IS
     '============================================
     Private Sub CalculateDimensions()
-        Dim HistoryWidth As Integer
         ' PINGTIMES IN STORED LIST FAR EXCEED THE WIDTH OF THE GRAPH, WHICH ALLOWS FOR ZOOMING IN
     End Sub
 #End Region
