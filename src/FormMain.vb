@@ -1,5 +1,5 @@
 Imports System.Drawing
-Imports System.Drawing.imaging
+Imports System.Drawing.Imaging
 Imports System.Drawing.Drawing2D
 Imports System.Drawing.Text
 

@@ -1,6 +1,6 @@
 Imports System.ComponentModel
 Imports System.Drawing
-Imports System.Drawing.imaging
+Imports System.Drawing.Imaging
 Imports System.Drawing.Drawing2D
 Imports System.Drawing.Text
 Imports System.Runtime.InteropServices
